@@ -20,7 +20,7 @@ Public Class ActivityTests
     End Function
 
     <Fact>
-    Public Sub RunEndsOnTheLicenceWithOutputsUntouched()
+    Public Sub RunEndsOnTheLicenceWithOutputsUntouchedAndWithoutAnEntryInATrackedError()
         Dim workflow As String = Path.GetTempFileName()
         Dim proxy As New RetrieveLinksActivityProxy With {.EntryInformation = New EntryInformation82 With {.Id = 1}}
         Host.Host.SaveProxy(proxy, workflow)
@@ -29,6 +29,9 @@ Public Class ActivityTests
 
         Assert.Contains("Error: This activity is not licensed or the evaluation period is over." & Environment.NewLine & "Status: Closed" & Environment.NewLine &
                         "HasLinks: False" & Environment.NewLine & "LinkCount: 0" & Environment.NewLine & "EntryList: none" & Environment.NewLine & "LinkEntryIdList: " & Environment.NewLine, printed)
+
+        Host.Host.SaveProxy(New RetrieveLinksActivityProxy(), workflow)
+        Assert.StartsWith("Error: ", RunHost("run", workflow, "sample-repository.txt"))
         File.Delete(workflow)
     End Sub
 
