@@ -24,6 +24,7 @@ Public Class DesignerTests
         proxy.RetrievalOptions = New RetrievalOptions With {.LinkRelationShip = "Amendment", .ReverseRelationship = True}
         Using pane As New Host.DesignPane(proxy, workflow)
             pane.Show()
+            Assert.Equal("Retrieve Links", pane.Text)
             Dim rows As Control = pane.Controls(0)
             Assert.Equal({"Retrieve Links From", "Retrieval Options", "License Dialog"}, rows.Controls.OfType(Of Label)().Select(Function(label) label.Text))
             Assert.IsType(Of OptionControl)(rows.Controls(3))
