@@ -103,7 +103,7 @@ Namespace Laserfiche.RepositoryAccess
 
     Public NotInheritable Class EntryLinkType
         Public Shared Function EnumAll(session As Session) As List(Of EntryLinkTypeInfo)
-            Return New List(Of EntryLinkTypeInfo)(session.Repository.LinkTypes)
+            Return session.Repository.LinkTypes
         End Function
     End Class
 
