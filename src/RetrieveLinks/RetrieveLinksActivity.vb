@@ -228,7 +228,7 @@ Public Class RetrieveLinksActivity
                             End If
 
                             'link LTR retrieval + reverse (and reverse name exists)
-                            If RetrievalOptions.ReverseRelationship And reverseRelationship = RetrievalOptions.LinkRelationShip Then
+                            If RetrievalOptions.ReverseRelationship And reverseRelationship = RetrievalOptions.LinkRelationShip And Not linkExists Then
                                 outputList.Add(AddEntry(linkEntryID, session))
                                 linkExists = True
                             End If
@@ -264,9 +264,9 @@ Public Class RetrieveLinksActivity
 
     'Adds the entry to the list
     Private Function AddEntry(ByVal entryID As Integer, ByVal raSession As Session) As EntryInformation82
-        ' The document info is disposed once its path, ID, repository and UUID have been copied
+        ' The entry info is disposed once its path, ID, repository and UUID have been copied
         ' into the result.
-        Using entry As DocumentInfo = Document.GetDocumentInfo(entryID, raSession)
+        Using entry As EntryInfo = Laserfiche.RepositoryAccess.Entry.GetEntryInfo(entryID, raSession)
             Return New EntryInformation82(entry.Path, entry.Id, entry.Session.Repository.Name, entry.Session.Repository.ServerName, entry.Uuid)
         End Using
     End Function

@@ -65,24 +65,28 @@ Namespace Laserfiche.RepositoryAccess
 
     Public NotInheritable Class Entry
         Public Shared Function GetEntryInfo(entryId As Integer, session As Session) As EntryInfo
-            session.Repository.FindEntry(entryId)
-            Return New EntryInfo(entryId, session)
+            Dim entry As Tuple(Of String, Guid) = session.Repository.FindEntry(entryId)
+            Return New EntryInfo(entryId, entry.Item1, entry.Item2, session)
         End Function
     End Class
 
     Public Class EntryInfo
         Implements IDisposable
 
-        Private ReadOnly _id As Integer
-        Private ReadOnly _session As Session
+        Public ReadOnly Property Id As Integer
+        Public ReadOnly Property Path As String
+        Public ReadOnly Property Uuid As Guid
+        Public ReadOnly Property Session As Session
 
-        Friend Sub New(id As Integer, session As Session)
-            _id = id
-            _session = session
+        Friend Sub New(id As Integer, path As String, uuid As Guid, session As Session)
+            Me.Id = id
+            Me.Path = path
+            Me.Uuid = uuid
+            Me.Session = session
         End Sub
 
         Public Function GetEntryLinks() As List(Of EntryLinkInfo)
-            Return _session.Repository.Links.FindAll(Function(link) link.SourceId = _id OrElse link.TargetId = _id)
+            Return Session.Repository.Links.FindAll(Function(link) link.SourceId = Id OrElse link.TargetId = Id)
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
@@ -118,32 +122,6 @@ Namespace Laserfiche.RepositoryAccess
             Me.SourceLabel = sourceLabel
             Me.TargetLabel = targetLabel
             Me.Description = description
-        End Sub
-    End Class
-
-    Public NotInheritable Class Document
-        Public Shared Function GetDocumentInfo(entryId As Integer, session As Session) As DocumentInfo
-            Dim entry As Tuple(Of String, Guid) = session.Repository.FindEntry(entryId)
-            Return New DocumentInfo(entryId, entry.Item1, entry.Item2, session)
-        End Function
-    End Class
-
-    Public Class DocumentInfo
-        Implements IDisposable
-
-        Public ReadOnly Property Id As Integer
-        Public ReadOnly Property Path As String
-        Public ReadOnly Property Uuid As Guid
-        Public ReadOnly Property Session As Session
-
-        Friend Sub New(id As Integer, path As String, uuid As Guid, session As Session)
-            Me.Id = id
-            Me.Path = path
-            Me.Uuid = uuid
-            Me.Session = session
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
 
