@@ -166,7 +166,7 @@ Public Class RetrieveLinksActivity
     ''' ends the activity as Closed without calling the base Execute. Outputs not yet assigned keep
     ''' their previous values.
     ''' </summary>
-    Protected Overrides Function [Execute](ByVal executionContext As System.Workflow.ComponentModel.ActivityExecutionContext) As System.Workflow.ComponentModel.ActivityExecutionStatus
+    Protected Overrides Function Execute(ByVal executionContext As System.Workflow.ComponentModel.ActivityExecutionContext) As System.Workflow.ComponentModel.ActivityExecutionStatus
         Using connWrapper As ConnectionWrapper = executionContext.OpenConnectionRA92()
             Dim session As Session = connWrapper.Connection
             Dim licenseObject As CryptoLicense = ActivityLicense.CreateLicense()
